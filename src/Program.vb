@@ -8,8 +8,11 @@ Module Program
         Try
 
             ' The string "1" is stored as DWORD 1 because of RegistryValueKind.DWord.
-            Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\.NETFramework\v4.0.30319", "SchUseStrongCrypto", "1", RegistryValueKind.DWord)
-            Registry.SetValue("HKEY_LOCAL_MACHINE\SOFTWARE\Microsoft\.NETFramework\v4.0.30319", "SystemDefaultTlsVersions", "1", RegistryValueKind.DWord)
+            For Each view In {RegistryView.Registry32, RegistryView.Registry64}
+                Dim key = RegistryKey.OpenBaseKey(RegistryHive.LocalMachine, view).CreateSubKey("SOFTWARE\Microsoft\.NETFramework\v4.0.30319")
+                key.SetValue("SchUseStrongCrypto", "1", RegistryValueKind.DWord)
+                key.SetValue("SystemDefaultTlsVersions", "1", RegistryValueKind.DWord)
+            Next
             Console.WriteLine("Registry Keys are written for TLS 1.2.")
         Catch ex As Exception
             ' If the first write succeeded before a failure, it stays in place.
